@@ -176,7 +176,7 @@ Public Class Form1
                     If found >= 3 Then
                         Result = True
                         For i = 1 To found
-                            Field(needClear(i).X, needClear(i).Y) *= -1
+                            Field(needClear(i).X, needClear(i).Y) = -Math.Abs(Field(needClear(i).X, needClear(i).Y))
                         Next
                         numOfDestroyed += found
                     End If
@@ -207,6 +207,23 @@ Public Class Form1
         End If
         Return Result
     End Function
+    Private Sub AnalyseLink(ByVal m As Integer, ByVal n As Integer, ByVal Mode As DestroyMode)
+        ' Собирает в needClear связанные с (m, n) кружки того же цвета: по столбцу, по строке
+        ' или (Multigonal) во все четыре стороны
+        If analysed(m, n) Or Field(m, n) = 0 Then Exit Sub
+        analysed(m, n) = True
+        found += 1
+        needClear(found) = New Point(m, n)
+        Dim c As Integer = Math.Abs(Field(m, n))
+        If Mode <> DestroyMode.OnlyHorisontal Then
+            If n > 1 AndAlso Math.Abs(Field(m, n - 1)) = c Then AnalyseLink(m, n - 1, Mode)
+            If n < fn AndAlso Math.Abs(Field(m, n + 1)) = c Then AnalyseLink(m, n + 1, Mode)
+        End If
+        If Mode <> DestroyMode.OnlyVertical Then
+            If m > 1 AndAlso Math.Abs(Field(m - 1, n)) = c Then AnalyseLink(m - 1, n, Mode)
+            If m < fm AndAlso Math.Abs(Field(m + 1, n)) = c Then AnalyseLink(m + 1, n, Mode)
+        End If
+    End Sub
     Public Sub NewGame()
         score = 0
         time = 0
@@ -234,6 +251,8 @@ Public Class Form1
         NowGame = False
         TimerCount.Stop()
         TimerFall.Stop()
+        TimerIncrease.Stop()
+        TimerPausing.Stop()
         For m = 1 To fm
             For n = 1 To fn
                 Field(m, n) = 0
@@ -324,6 +343,26 @@ Public Class Form1
             sender.stop()
             AddNew()
         End If
+    End Sub
+
+    Private Sub PictureBox1_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ' Щелчок по полю: выбрать кружок, поменять его с соседним или снять выбор
+        If Not NowGame Or TimerFall.Enabled Or TimerIncrease.Enabled Or TimerPausing.Enabled Then Exit Sub
+        Dim p As Point = CType(e, MouseEventArgs).Location
+        Dim cell As New Point(p.X \ (2 * radius) + 1, p.Y \ (2 * radius) + 1)
+        If cell.X > fm Or cell.Y > fn Then Exit Sub
+        If selected(OneSelected.X, OneSelected.Y) Then
+            selected(OneSelected.X, OneSelected.Y) = False
+            If distance(OneSelected, cell) = 1 Then
+                TryMoveFirst = OneSelected
+                TryMoveSecond = cell
+                TryMove()
+            End If
+        Else
+            OneSelected = cell
+            selected(cell.X, cell.Y) = True
+        End If
+        DrawField()
     End Sub
 
     Private Sub TimerCount_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles TimerCount.Tick
