@@ -97,11 +97,18 @@ Public Class Form1
                     ' Each cell is 2*radius wide; the ellipse stays centred as rad shrinks and is
                     ' drawn higher pixels above its cell.
                     rect = New Rectangle((m - 1) * a + radius - rad(m, n), -higher(m, n) + (n - 1) * a + radius - rad(m, n), 2 * rad(m, n), 2 * rad(m, n))
-                    g.FillEllipse(New SolidBrush(colors(Math.Abs(Field(m, n)))), rect)
-                    If (selected(m, n)) Then g.DrawEllipse(New Pen(Color.Black, 3), rect)
+                    Using br As New SolidBrush(colors(Math.Abs(Field(m, n))))
+                        g.FillEllipse(br, rect)
+                    End Using
+                    If (selected(m, n)) Then
+                        Using p As New Pen(Color.Black, 3)
+                            g.DrawEllipse(p, rect)
+                        End Using
+                    End If
                 End If
             Next
         Next
+        g.Dispose()
 
         PictureBox1.Image = bm
     End Sub
