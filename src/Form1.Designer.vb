@@ -34,7 +34,7 @@ Partial Class Form1
         Me.LabelScore = New System.Windows.Forms.Label()
         Me.ButtonSettings = New System.Windows.Forms.Button()
         Me.ButtonStopGame = New System.Windows.Forms.Button()
-        Me.Button1 = New System.Windows.Forms.Button()
+        Me.ButtonExit = New System.Windows.Forms.Button()
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -119,23 +119,23 @@ Partial Class Form1
         Me.ButtonStopGame.Text = "Закончить игру"
         Me.ButtonStopGame.UseVisualStyleBackColor = True
         '
-        'Button1
+        'ButtonExit
         '
-        Me.Button1.Font = New System.Drawing.Font("Comic Sans MS", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Button1.Location = New System.Drawing.Point(684, 445)
-        Me.Button1.Margin = New System.Windows.Forms.Padding(3, 5, 3, 5)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(158, 48)
-        Me.Button1.TabIndex = 7
-        Me.Button1.Text = "Выход"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.ButtonExit.Font = New System.Drawing.Font("Comic Sans MS", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.ButtonExit.Location = New System.Drawing.Point(684, 445)
+        Me.ButtonExit.Margin = New System.Windows.Forms.Padding(3, 5, 3, 5)
+        Me.ButtonExit.Name = "ButtonExit"
+        Me.ButtonExit.Size = New System.Drawing.Size(158, 48)
+        Me.ButtonExit.TabIndex = 7
+        Me.ButtonExit.Text = "Выход"
+        Me.ButtonExit.UseVisualStyleBackColor = True
         '
         'Form1
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(9.0!, 20.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(960, 648)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.ButtonExit)
         Me.Controls.Add(Me.ButtonStopGame)
         Me.Controls.Add(Me.PictureBox1)
         Me.Controls.Add(Me.ButtonSettings)
@@ -161,6 +161,6 @@ Partial Class Form1
     Friend WithEvents LabelScore As System.Windows.Forms.Label
     Friend WithEvents ButtonSettings As System.Windows.Forms.Button
     Friend WithEvents ButtonStopGame As System.Windows.Forms.Button
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents ButtonExit As System.Windows.Forms.Button
 
 End Class

@@ -377,7 +377,7 @@ Public Class Form1
         LabelTime.Text = "Время: " & time \ 60 & " мин. " & time Mod 60 & "c."
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonSettings.Click
+    Private Sub ButtonSettings_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonSettings.Click
         If Not NowGame Then Form2.Show()
     End Sub
 
@@ -388,7 +388,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub Button1_Click_1(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click
+    Private Sub ButtonExit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonExit.Click
         If MsgBox("Вы уверены?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then Application.Exit()
     End Sub
 End Class

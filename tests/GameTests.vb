@@ -264,10 +264,10 @@ Public Class GameTests
     Public Sub ExitAsksBeforeEnding()
         WithForm1(Sub(f)
                       Answer(DialogResult.No)
-                      f.Button1.PerformClick()
+                      f.ButtonExit.PerformClick()
                       Assert.True(f.Visible)
                       Answer(DialogResult.Yes)
-                      f.Button1.PerformClick()
+                      f.ButtonExit.PerformClick()
                       Assert.False(f.Visible)
                   End Sub)
     End Sub
