@@ -303,18 +303,18 @@ Public Class Form1
     End Sub
 
     Private Sub TimerFall_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles TimerFall.Tick
-        Dim n As Boolean = True
+        Dim finished As Boolean = True
         For m = 1 To fm
             For i = 1 To fn
                 If higher(m, i) > 0 Then
                     ' With radius 10, each 10 ms tick lowers a ball 2 px.
                     higher(m, i) -= radius / 5
-                    n = False
+                    finished = False
                 End If
             Next
         Next
         DrawField()
-        If (n) Then
+        If (finished) Then
             My.Computer.Audio.Stop()
             sender.stop()
             Destroy(UsingDestroyMode)
@@ -326,7 +326,7 @@ Public Class Form1
     End Sub
 
     Private Sub TimerIncrease_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles TimerIncrease.Tick
-        Dim n As Boolean = True
+        Dim finished As Boolean = True
 
         For m = 1 To fm
             For i = 1 To fn
@@ -337,12 +337,12 @@ Public Class Form1
                         ' Reset so the next ball that falls into this cell is drawn at full size.
                         rad(m, i) = radius
                     End If
-                    n = False
+                    finished = False
                 End If
             Next
         Next
         DrawField()
-        If (n) Then
+        If (finished) Then
             ' Points are added only after every marked ball has shrunk away. AddNew then refills
             ' the gaps, and the fall and destroy cycle repeats until Destroy finds no run.
             If Not NowCreating Then score += numOfDestroyed
