@@ -65,7 +65,7 @@ Public Class Form1
         colors(10) = Color.Pink
 
         ' With radius 10 and a 20 by 20 grid the picture is 405 px square.
-        PictureBox1.Size = New Point(2 * radius * fm + 5, 2 * radius * fn + 5)
+        PictureBox1.Size = New Size(2 * radius * fm + 5, 2 * radius * fn + 5)
         PictureBox1.Image = New Bitmap(PictureBox1.Width, PictureBox1.Height)
         LabelScore.Text = ""
         LabelTime.Text = ""
